@@ -5,6 +5,18 @@ Module basORCA_Shinryo_Search
     ''' </summary>
     Public strTokumeiMode As String = "0"
 
+    ' 試用期間日数
+    Public intFreeDay As Integer
+    ' 製品ID
+    Public strProductID1 As String
+    Public strProductID2 As String
+    ' パス方式
+    Public intPassHoushiki As Integer
+    ' パスワードを取得するメンバーHP
+    Public strMemberHP As String
+    ' -1=終了、0=試用中、1=登録済み
+    Public intUserComplet As Integer = -1
+
     '==============================================================================
     '   機能      : INI ファイル読込
     '   返り値    : 0       - 正常

@@ -117,8 +117,8 @@ Public Class frmMain
             ' 患者番号
             If Me.txtSPTCode.Text.Length > 0 Then
                 strWDay1 = Create_OrcaKanjyaCode(Me.txtSPTCode.Text)
-                ' ptnum is compared with the text exactly as typed.
-                strWHERE = strWHERE & " AND ptnum=" & Quote_Literal(Me.txtSPTCode.Text)
+                ' ptnum is compared with the patient number as ORCA stores it.
+                strWHERE = strWHERE & " AND ptnum=" & Quote_Literal(strWDay1)
             End If
             ' 診療名
             If Me.txtSName.Text.Length > 0 Then
