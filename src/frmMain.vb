@@ -161,13 +161,13 @@ Public Class frmMain
             strFROM5 = " FROM ((tbl_ptnum INNER JOIN tbl_ptinf ON tbl_ptnum.ptid = tbl_ptinf.ptid) INNER JOIN (tbl_sryact LEFT JOIN tbl_tensu ON tbl_sryact.srycd5 = tbl_tensu.srycd) ON tbl_ptinf.ptid = tbl_sryact.ptid) INNER JOIN tbl_sryacct_main ON (tbl_sryact.zainum = tbl_sryacct_main.zainum) AND (tbl_sryact.sryym = tbl_sryacct_main.sryym) AND (tbl_sryact.sryka = tbl_sryacct_main.sryka) AND (tbl_sryact.nyugaikbn = tbl_sryacct_main.nyugaikbn) AND (tbl_sryact.ptid = tbl_sryacct_main.ptid)"
 
             ' DISTINCT applies inside each branch only, and UNION ALL keeps repeats across slots.
-            ' strWHERE is appended to every branch, and the ORDER BY after the last branch sorts
-            ' the combined result.
-            lngReturn = Me.Set_Data(strSELECT1 & strFROM1 & strWHERE & " UNION ALL " _
+            ' strWHERE is appended to every branch. The branches are wrapped in one SELECT, so its
+            ' ORDER BY sorts the combined result and may use an expression (ターミナルデジット).
+            lngReturn = Me.Set_Data("SELECT * FROM (" & strSELECT1 & strFROM1 & strWHERE & " UNION ALL " _
                 & strSELECT2 & strFROM2 & strWHERE & " UNION ALL " _
                 & strSELECT3 & strFROM3 & strWHERE & " UNION ALL " _
                 & strSELECT4 & strFROM4 & strWHERE & " UNION ALL " _
-                & strSELECT5 & strFROM5 & strWHERE & strORDER)
+                & strSELECT5 & strFROM5 & strWHERE & ") AS u" & strORDER)
 
         Catch ex As Exception
 
