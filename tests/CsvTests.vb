@@ -20,6 +20,20 @@ Public Class CsvTests
     End Sub
 
     <Fact>
+    Sub Export_before_a_search_shows_the_start_error()
+        Dim strCaption As String = ""
+        Reset_All()
+        Using frm = Open_Main()
+            On_Modal(Sub(f)
+                         strCaption = f.Text
+                         f.Close()
+                     End Sub)
+            frm.cmdOut.PerformClick()
+        End Using
+        Assert.Equal("開始エラー", strCaption)
+    End Sub
+
+    <Fact>
     Sub Folder_that_does_not_exist_gives_minus_1()
         Using dgv As New DataGridView
             dgv.Columns.Add("c", "c")

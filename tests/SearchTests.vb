@@ -133,6 +133,34 @@ Public Class SearchTests
     End Sub
 
     <Fact>
+    Sub First_start_asks_for_the_settings_and_reaches_the_database()
+        Dim strCaption As String = ""
+        Add_Patient(1, "00001", "ア", "患者", "1", "19800115")
+        Add_Tensu("111000001", "初診料")
+        Add_Act(1, "201409", 1, {"111000001"}, {1}, Days(1, 1))
+        strORCAIPAddress = ""
+        On_Modal(Sub(f) DirectCast(f, frmKaniPass).cmdTrial.PerformClick(),
+                 Sub(f)
+                     strCaption = f.Text
+                     f.Close()
+                 End Sub,
+                 Sub(f)
+                     Dim frmS = DirectCast(f, frmORCASetting2_2)
+                     frmS.txtIPAddress.Text = "127.0.0.1"
+                     frmS.txtPort.Text = strPort
+                     frmS.txtDBName.Text = "orca"
+                     frmS.txtUser.Text = "orca"
+                     frmS.txtPassword.Text = "orca"
+                     frmS.cmdOK.PerformClick()
+                 End Sub)
+        Using frm As New frmMain
+            frm.Show()
+            Assert.Equal("初回起動", strCaption)
+            Assert.Single(Search(frm, #9/1/2014#, #9/1/2014#))
+        End Using
+    End Sub
+
+    <Fact>
     Sub Era_boundaries()
         Assert.Equal("M45.07.29", Convert_ORCADate_Wareki2("19120729"))
         Assert.Equal("T01.07.30", Convert_ORCADate_Wareki2("19120730"))
