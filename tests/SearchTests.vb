@@ -126,7 +126,6 @@ Public Class SearchTests
         strORCAIPAddress = "" : strORCAPort = "" : strORCADBName = "" : strORCAUser = "" : strORCAPassword = ""
         Get_Sys_ORCA2()
         Assert.Equal("192.0.2.1|5433|orcadb|orcauser|secret", String.Join("|", strORCAIPAddress, strORCAPort, strORCADBName, strORCAUser, strORCAPassword))
-        WritePrivateProfileString("ORCA", "Port", "", Get_IniPath())
         IO.File.WriteAllText(Get_IniPath().Replace("\", "/"), "[ORCA]" & vbLf & "IPAddress=h" & vbLf)
         Get_Sys_ORCA2()
         Assert.Equal("5432", strORCAPort)

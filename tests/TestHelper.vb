@@ -5,17 +5,22 @@ Module TestHelper
 
     Public ReadOnly strPort As String = If(Environment.GetEnvironmentVariable("ORCA_PORT"), "15432")
 
-    ' ORCA スタンドインで SQL を実行する（テスト用のデータ）
-    Sub Db(ByVal ParamArray strSQL() As String)
-        Using cn As New Npgsql.NpgsqlConnection("Host=127.0.0.1;Port=" & strPort & ";Database=orca;Username=orca;Password=orca")
-            cn.Open()
-            For Each s In strSQL
-                Using cmd As New Npgsql.NpgsqlCommand(s, cn)
-                    cmd.ExecuteNonQuery()
-                End Using
+    ' ORCA スタンドインで SQL を実行する（値は @p0, @p1 ... で渡す）
+    Sub Db(ByVal strSQL As String, ByVal ParamArray values() As Object)
+        Using cn As New Npgsql.NpgsqlConnection("Host=127.0.0.1;Port=" & strPort & ";Database=orca;Username=orca;Password=orca"),
+              cmd As New Npgsql.NpgsqlCommand(strSQL, cn)
+            For i = 0 To values.Length - 1
+                cmd.Parameters.AddWithValue("p" & i, If(values(i), DBNull.Value))
             Next
+            cn.Open()
+            cmd.ExecuteNonQuery()
         End Using
     End Sub
+
+    ' @p0 から n 個のパラメータ
+    Private Function Params(ByVal n As Integer) As String
+        Return String.Join(",", Enumerable.Range(0, n).Select(Function(i) "@p" & i))
+    End Function
 
     ' テーブルを空にして INI ファイルを消す
     Sub Reset_All()
@@ -25,24 +30,25 @@ Module TestHelper
     End Sub
 
     Sub Add_Patient(ByVal intPtid As Integer, ByVal strPtnum As String, ByVal strKana As String, ByVal strName As String, ByVal strSex As String, ByVal strBirthday As String)
-        Db(String.Format("INSERT INTO tbl_ptnum VALUES ({0},'{1}')", intPtid, strPtnum),
-           String.Format("INSERT INTO tbl_ptinf VALUES ({0},'{1}','{2}','{3}','{4}')", intPtid, strKana, strName, strSex, strBirthday))
+        Db("INSERT INTO tbl_ptnum VALUES (@p0,@p1)", intPtid, strPtnum)
+        Db("INSERT INTO tbl_ptinf VALUES (@p0,@p1,@p2,@p3,@p4)", intPtid, strKana, strName, strSex, strBirthday)
     End Sub
 
     Sub Add_Tensu(ByVal strCode As String, ByVal strName As String)
-        Db(String.Format("INSERT INTO tbl_tensu VALUES ('{0}','99999999','{1}','{1}カナ')", strCode, strName))
+        Db("INSERT INTO tbl_tensu VALUES (@p0,'99999999',@p1,@p2)", strCode, strName, strName & "カナ")
     End Sub
 
     ' 1剤分の診療行為（コード1～5と数量）と、日ごとの回数（day => 回数、他は0）
     Sub Add_Act(ByVal intPtid As Integer, ByVal strYM As String, ByVal intZainum As Integer, ByVal strCodes() As String, ByVal decSuryo() As Decimal, ByVal dicDays As Dictionary(Of Integer, Integer))
-        Dim strCd As String = "", strCnt As String = ""
+        Dim lstKey As New List(Of Object) From {intPtid, "01", strYM, "1", intZainum}
+        Dim lstAct As New List(Of Object)(lstKey)
         For i = 0 To 4
-            strCd &= ",srycd" & (i + 1) & ",srysuryo" & (i + 1)
-            strCnt &= If(i < strCodes.Length, ",'" & strCodes(i) & "'," & decSuryo(i), ",NULL,NULL")
+            lstAct.Add(If(i < strCodes.Length, strCodes(i), Nothing))
+            lstAct.Add(If(i < strCodes.Length, CObj(decSuryo(i)), Nothing))
         Next
-        Dim strDays = Enumerable.Range(1, 31).Select(Function(d) If(dicDays.ContainsKey(d), dicDays(d), 0).ToString())
-        Db(String.Format("INSERT INTO tbl_sryact (ptid,sryka,sryym,nyugaikbn,zainum{0}) VALUES ({1},'01','{2}','1',{3}{4})", strCd, intPtid, strYM, intZainum, strCnt),
-           String.Format("INSERT INTO tbl_sryacct_main VALUES ({0},'01','{1}','1',{2},{3})", intPtid, strYM, intZainum, String.Join(",", strDays)))
+        Db("INSERT INTO tbl_sryact (ptid,sryka,sryym,nyugaikbn,zainum,srycd1,srysuryo1,srycd2,srysuryo2,srycd3,srysuryo3,srycd4,srysuryo4,srycd5,srysuryo5) VALUES (" & Params(15) & ")", lstAct.ToArray())
+        lstKey.AddRange(Enumerable.Range(1, 31).Select(Function(d) CObj(If(dicDays.ContainsKey(d), dicDays(d), 0))))
+        Db("INSERT INTO tbl_sryacct_main VALUES (" & Params(36) & ")", lstKey.ToArray())
     End Sub
 
     ' 開いたモーダル画面を開いた順に handlers で操作する
