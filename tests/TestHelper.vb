@@ -52,7 +52,7 @@ Module TestHelper
     End Sub
 
     ' 開いたモーダル画面を開いた順に handlers で操作する
-    Function On_Modal(ByVal ParamArray handlers() As Action(Of Form)) As Timer
+    Sub On_Modal(ByVal ParamArray handlers() As Action(Of Form))
         Dim queue As New Queue(Of Action(Of Form))(handlers)
         Dim done As New HashSet(Of Form)
         Dim tmr As New Timer With {.Interval = 50}
@@ -64,8 +64,7 @@ Module TestHelper
                                  Next
                              End Sub
         tmr.Start()
-        Return tmr
-    End Function
+    End Sub
 
     ' 簡易パスワード画面で「試用」を押してメイン画面を開く（ORCA 設定はスタンドイン）
     Function Open_Main() As frmMain
