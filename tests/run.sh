@@ -11,4 +11,4 @@ export ORCA_PORT=${ORCA_PORT:-15432} MONO_IOMAP=all LANG=ja_JP.UTF-8 DOTNET_CLI_
 bash stubs/orca/start.sh
 x=""
 [ -n "$DISPLAY" ] || x="xvfb-run -a"
-timeout 1200 $x dotnet test tests/ORCAShinryoSearch.Tests.vbproj
+$x dotnet test tests/ORCAShinryoSearch.Tests.vbproj --blame-hang-timeout 60s --blame-hang-dump-type none
