@@ -78,6 +78,7 @@ Partial Class frmAbout2
         Me.MinimizeBox = False
         Me.Name = "frmAbout2"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "バージョン情報"
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
