@@ -32,6 +32,7 @@ Public strUpdate_Version As String
 
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message, "エラー発生", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             lngRet = 1
         End Try
         Return lngRet
@@ -41,7 +42,7 @@ Public strUpdate_Version As String
     Public Function Check_Update() As Boolean
         Dim Dat_Pos As Integer
         Dim Dat_Pos2 As Integer
-        Dim wcClient As Net.WebClient
+        Dim wcClient As Net.WebClient = Nothing
         Dim wcResult As String
         Dim ret As Boolean
         Dim Version_String As String
@@ -61,9 +62,12 @@ Public strUpdate_Version As String
             wcClient.Dispose()
 
             Dat_Pos = wcResult.IndexOf("Ver-", 0)
-            If Dat_Pos <> 0 Then
+            If Dat_Pos >= 0 Then
                 Dat_Pos2 = wcResult.IndexOf(" は", Dat_Pos)
                 Version_String = wcResult.Substring(Dat_Pos, Dat_Pos2 - Dat_Pos)
+            Else
+                ' バージョンのないページは読めないページとする
+                Throw New FormatException("バージョン情報が見つかりません。")
             End If
 
             If Version_String <> Local_Version Then
@@ -74,7 +78,9 @@ Public strUpdate_Version As String
             End If
 
         Catch ex As Exception
-            ret = False
+            ' 読めないときも WebClient を解放し、エラーは呼び出し元で表示する
+            If wcClient IsNot Nothing Then wcClient.Dispose()
+            Throw
         End Try
         Return ret
     End Function

@@ -1,5 +1,8 @@
 Public Class frmMain
 
+    ' Set_Data の読込中
+    Private blnSetData As Boolean = False
+
     Private Sub cmdEnd_Click(sender As Object, e As EventArgs) Handles cmdEnd.Click
         Me.Close()
     End Sub
@@ -170,7 +173,7 @@ Public Class frmMain
                 & strSELECT5 & strFROM5 & strWHERE & ") AS u" & strORDER)
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "エラー発生", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
     End Sub
 
@@ -248,7 +251,7 @@ Public Class frmMain
         Catch ex As Exception
             ' The check relies on the text of the exception message. A message in another language
             ' falls to the generic branch and leaves NpgsqlConnOpen unchanged.
-            If ex.Message.IndexOf("接続の確立に失敗") > 0 Then
+            If ex.Message.IndexOf("接続の確立に失敗") >= 0 Then
                 MessageBox.Show("ORCAに接続できません。", "ORCA接続エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 NpgsqlConnOpen = False
             Else
@@ -334,6 +337,10 @@ Public Class frmMain
         Dim strWZainum1 As String = ""
         Dim strWZainum2 As String = ""
 
+        ' 読込中に再び呼ばれたとき（DoEvents 中の検索ボタン）は何もしない
+        If blnSetData Then Return -1
+        blnSetData = True
+
         Try
 
             ' 行をクリア
@@ -356,7 +363,7 @@ Public Class frmMain
             If NpgsqlDataRdr IsNot Nothing AndAlso NpgsqlDataRdr.HasRows Then
                 ' The counter starts at -1 so the first Rows.Add is row 0. It matches the last
                 ' added row only because the grid was cleared above and nothing else adds rows
-                ' during the loop.
+                ' during the loop (a second Set_Data returns at once while this one runs).
                 intRowsCount = -1
                 intCount = 0
 
@@ -391,6 +398,8 @@ Public Class frmMain
 
                         ' 31日分の実施回数をチェック
                         For intDay = 1 To 31
+                            ' 読込中に画面を閉じたときは読込をやめる
+                            If Me.IsDisposed Then Exit While
                             strWDay = "Day_" & intDay.ToString
                             ' Only text of exactly "0" skips a day. Every other value, even empty,
                             ' adds one grid row dated from sryym and the day; "201409" and day 5
@@ -453,6 +462,7 @@ Public Class frmMain
         ' マウスカーソル
         Cursor.Current = Cursors.Default
 
+        blnSetData = False
         Return lngReturn
 
     End Function
