@@ -14,10 +14,15 @@ if [ ! -s "$data/PG_VERSION" ]; then
     [ "$(id -u)" = 0 ] && chown postgres "$data"
     as_pg "$bin/initdb" -D "$data" -U postgres --auth-local=trust --auth-host=scram-sha-256 -E UTF8 --locale=C >/dev/null
 fi
-if ! as_pg "$bin/pg_ctl" -D "$data" status >/dev/null 2>&1; then
+# a server killed without a shutdown leaves its pid file, and that pid may be a zombie or
+# another process by now; its children may still hold the memory for a moment, so try again
+alive() { [ -n "$1" ] && [ "$(cat "/proc/$1/comm" 2>/dev/null)" = postgres ] && ! grep -qs '^State:.*Z' "/proc/$1/status"; }
+for try in 1 2 3 4 5; do
+    as_pg "$bin/pg_isready" -q -h "$data" -p "$port" && break
+    alive "$(head -n 1 "$data/postmaster.pid" 2>/dev/null)" || rm -f "$data/postmaster.pid"
     as_pg "$bin/pg_ctl" -D "$data" -l "$data/server.log" -w \
-        -o "-c listen_addresses=127.0.0.1 -c port=$port -c unix_socket_directories=$data" start >/dev/null
-fi
+        -o "-c listen_addresses=127.0.0.1 -c port=$port -c unix_socket_directories=$data" start >/dev/null 2>&1 || sleep 1
+done
 
 sql() { as_pg "$bin/psql" -h "$data" -p "$port" -U postgres -v ON_ERROR_STOP=1 -qAt "$@"; }
 [ "$(sql -d postgres -c "SELECT 1 FROM pg_roles WHERE rolname='orca'")" = 1 ] || \
