@@ -315,14 +315,12 @@ Public Class frmMain
         ' 戻り値　0=正常終了、0以外=エラー
 
         Dim lngReturn As Integer = -1
-        Dim intTemp As Integer = 0
         Dim intRowsCount As Integer = 0
-        Dim intCount As Integer = 0
         Dim intDay As Integer = 0
 
         Dim strKanjyaCode As String
         Dim strWName As String
-        Dim strWMonth As String
+        Dim strWKanjiName As String
         Dim strWDay As String
 
         Dim strWSex As String
@@ -333,9 +331,6 @@ Public Class frmMain
         Dim strRKana As String
         Dim strSuryo As String
         Dim decSuryo As Decimal
-
-        Dim strWZainum1 As String = ""
-        Dim strWZainum2 As String = ""
 
         ' 読込中に再び呼ばれたとき（DoEvents 中の検索ボタン）は何もしない
         If blnSetData Then Return -1
@@ -365,79 +360,73 @@ Public Class frmMain
                 ' added row only because the grid was cleared above and nothing else adds rows
                 ' during the loop (a second Set_Data returns at once while this one runs).
                 intRowsCount = -1
-                intCount = 0
 
                 ' 再描画停止
                 Me.dgvData.Visible = False
 
                 ' 複数データがある場合
                 While NpgsqlDataRdr.Read
-                    intTemp = 1
-                    If intTemp = 1 Then
-                        strKanjyaCode = NpgsqlDataRdr("ptnum").ToString.Trim
+                    strKanjyaCode = NpgsqlDataRdr("ptnum").ToString.Trim
 
-                        strWName = NpgsqlDataRdr("kananame").ToString.Trim
-                        strWMonth = NpgsqlDataRdr("name").ToString.Trim
+                    strWName = NpgsqlDataRdr("kananame").ToString.Trim
+                    strWKanjiName = NpgsqlDataRdr("name").ToString.Trim
 
-                        ' Any sex value other than "2", including empty, shows as 男.
-                        If NpgsqlDataRdr("sex").ToString = "2" Then
-                            strWSex = "女"
-                        Else
-                            strWSex = "男"
-                        End If
-                        strWBirthDay = Convert_ORCADate_Wareki2(NpgsqlDataRdr("birthday").ToString.Trim)
-                        strRCode = NpgsqlDataRdr("RCODE").ToString.Trim
-                        strRName = NpgsqlDataRdr("RNAME").ToString.Trim
-                        strRKana = NpgsqlDataRdr("RKANA").ToString.Trim
-                        ' CStr on a null quantity throws. The load then ends in the Catch, leaves
-                        ' the rows added so far in the grid, and returns -1. A quantity of 1234.5
-                        ' shows as "1,234.50".
-                        decSuryo = Decimal.Parse(CStr(NpgsqlDataRdr("SURYO")))
-                        strSuryo = decSuryo.ToString("#,##0.00")
-                        strWDate = NpgsqlDataRdr("sryym").ToString.Substring(0, 4) & "/" & NpgsqlDataRdr("sryym").ToString.Substring(4, 2)
-
-                        ' 31日分の実施回数をチェック
-                        For intDay = 1 To 31
-                            ' 読込中に画面を閉じたときは読込をやめる
-                            If Me.IsDisposed Then Exit While
-                            strWDay = "Day_" & intDay.ToString
-                            ' Only text of exactly "0" skips a day. Every other value, even empty,
-                            ' adds one grid row dated from sryym and the day; "201409" and day 5
-                            ' give "2014/09/05".
-                            If Not NpgsqlDataRdr(strWDay).ToString.Trim = "0" Then
-                                intRowsCount += 1
-
-                                Me.dgvData.Rows.Add()
-
-                                ' Only the value "0" shows plain text. Any other mode masks the
-                                ' first three columns, while sex, birthday and the rest are shown
-                                ' as read.
-                                If strTokumeiMode = "0" Then
-                                    Me.dgvData.Rows(intRowsCount).Cells(0).Value = strKanjyaCode
-                                    Me.dgvData.Rows(intRowsCount).Cells(1).Value = strWName
-                                    Me.dgvData.Rows(intRowsCount).Cells(2).Value = strWMonth
-                                Else
-                                    Me.dgvData.Rows(intRowsCount).Cells(0).Value = Convert_Tokumei(strKanjyaCode, 3, "X")
-                                    Me.dgvData.Rows(intRowsCount).Cells(1).Value = Convert_Tokumei(strWName, 2, "〇")
-                                    Me.dgvData.Rows(intRowsCount).Cells(2).Value = Convert_Tokumei(strWMonth, 1, "〇")
-                                End If
-                                Me.dgvData.Rows(intRowsCount).Cells(3).Value = strWSex
-                                Me.dgvData.Rows(intRowsCount).Cells(4).Value = strWBirthDay
-                                Me.dgvData.Rows(intRowsCount).Cells(5).Value = strWDate & "/" & intDay.ToString("00")
-                                Me.dgvData.Rows(intRowsCount).Cells(6).Value = strRCode
-                                Me.dgvData.Rows(intRowsCount).Cells(7).Value = strRName
-                                Me.dgvData.Rows(intRowsCount).Cells(8).Value = strSuryo
-                                Me.dgvData.Rows(intRowsCount).Cells(9).Value = strRKana
-
-
-                                intCount += 1
-                            End If
-                            ' DoEvents lets queued UI events, button clicks included, run between
-                            ' rows, so the window keeps responding during long loads.
-                            Application.DoEvents()
-                        Next
-
+                    ' Any sex value other than "2", including empty, shows as 男.
+                    If NpgsqlDataRdr("sex").ToString = "2" Then
+                        strWSex = "女"
+                    Else
+                        strWSex = "男"
                     End If
+                    strWBirthDay = Convert_ORCADate_Wareki2(NpgsqlDataRdr("birthday").ToString.Trim)
+                    strRCode = NpgsqlDataRdr("RCODE").ToString.Trim
+                    strRName = NpgsqlDataRdr("RNAME").ToString.Trim
+                    strRKana = NpgsqlDataRdr("RKANA").ToString.Trim
+                    ' CStr on a null quantity throws. The load then ends in the Catch, leaves
+                    ' the rows added so far in the grid, and returns -1. A quantity of 1234.5
+                    ' shows as "1,234.50".
+                    decSuryo = Decimal.Parse(CStr(NpgsqlDataRdr("SURYO")))
+                    strSuryo = decSuryo.ToString("#,##0.00")
+                    strWDate = NpgsqlDataRdr("sryym").ToString.Substring(0, 4) & "/" & NpgsqlDataRdr("sryym").ToString.Substring(4, 2)
+
+                    ' 31日分の実施回数をチェック
+                    For intDay = 1 To 31
+                        ' 読込中に画面を閉じたときは読込をやめる
+                        If Me.IsDisposed Then Exit While
+                        strWDay = "Day_" & intDay.ToString
+                        ' Only text of exactly "0" skips a day. Every other value, even empty,
+                        ' adds one grid row dated from sryym and the day; "201409" and day 5
+                        ' give "2014/09/05".
+                        If Not NpgsqlDataRdr(strWDay).ToString.Trim = "0" Then
+                            intRowsCount += 1
+
+                            Me.dgvData.Rows.Add()
+
+                            ' Only the value "0" shows plain text. Any other mode masks the
+                            ' first three columns, while sex, birthday and the rest are shown
+                            ' as read.
+                            If strTokumeiMode = "0" Then
+                                Me.dgvData.Rows(intRowsCount).Cells(0).Value = strKanjyaCode
+                                Me.dgvData.Rows(intRowsCount).Cells(1).Value = strWName
+                                Me.dgvData.Rows(intRowsCount).Cells(2).Value = strWKanjiName
+                            Else
+                                Me.dgvData.Rows(intRowsCount).Cells(0).Value = Convert_Tokumei(strKanjyaCode, 3, "X")
+                                Me.dgvData.Rows(intRowsCount).Cells(1).Value = Convert_Tokumei(strWName, 2, "〇")
+                                Me.dgvData.Rows(intRowsCount).Cells(2).Value = Convert_Tokumei(strWKanjiName, 1, "〇")
+                            End If
+                            Me.dgvData.Rows(intRowsCount).Cells(3).Value = strWSex
+                            Me.dgvData.Rows(intRowsCount).Cells(4).Value = strWBirthDay
+                            Me.dgvData.Rows(intRowsCount).Cells(5).Value = strWDate & "/" & intDay.ToString("00")
+                            Me.dgvData.Rows(intRowsCount).Cells(6).Value = strRCode
+                            Me.dgvData.Rows(intRowsCount).Cells(7).Value = strRName
+                            Me.dgvData.Rows(intRowsCount).Cells(8).Value = strSuryo
+                            Me.dgvData.Rows(intRowsCount).Cells(9).Value = strRKana
+
+                        End If
+                        ' DoEvents lets queued UI events, button clicks included, run between
+                        ' rows, so the window keeps responding during long loads.
+                        Application.DoEvents()
+                    Next
+
 
                     Application.DoEvents()
 
