@@ -94,8 +94,8 @@ Public Class frmMain
         Dim strFROM5 As String
         Dim strORDER As String = ""
 
-        Dim strWDay1 As String
-        Dim strWDay2 As String
+        Dim strWMonth1 As String
+        Dim strWMonth2 As String
         Dim strSELECT1 As String
         Dim strSELECT2 As String
         Dim strSELECT3 As String
@@ -108,20 +108,19 @@ Public Class frmMain
             ' The picker text is cut by position, so it must read year/month/day with a four-digit
             ' year first; 2014/09/11 gives "201409". Any other short date format gives a wrong
             ' month key or throws.
-            strWDay1 = Me.txtDay1.Text.Substring(0, 4) & Me.txtDay1.Text.Substring(5, 2)
-            strWDay2 = Me.txtDay2.Text.Substring(0, 4) & Me.txtDay2.Text.Substring(5, 2)
+            strWMonth1 = Me.txtDay1.Text.Substring(0, 4) & Me.txtDay1.Text.Substring(5, 2)
+            strWMonth2 = Me.txtDay2.Text.Substring(0, 4) & Me.txtDay2.Text.Substring(5, 2)
 
             ' Month keys are fixed-width yyyymm strings, so the string BETWEEN is a month range
             ' that includes both ends. Because the tbl_tensu conditions sit in WHERE, a code slot
             ' with no matching tbl_tensu row yields no row, even though that join is LEFT.
             strWHERE = " where tbl_tensu.yukoedymd='99999999' AND " _
-                & "tbl_sryact.sryym between '" & strWDay1 & "' And '" & strWDay2 & "'"
+                & "tbl_sryact.sryym between '" & strWMonth1 & "' And '" & strWMonth2 & "'"
 
             ' 患者番号
             If Me.txtSPTCode.Text.Length > 0 Then
-                strWDay1 = Create_OrcaKanjyaCode(Me.txtSPTCode.Text)
                 ' ptnum is compared with the patient number as ORCA stores it.
-                strWHERE = strWHERE & " AND ptnum=" & Quote_Literal(strWDay1)
+                strWHERE = strWHERE & " AND ptnum=" & Quote_Literal(Create_OrcaKanjyaCode(Me.txtSPTCode.Text))
             End If
             ' 診療名
             If Me.txtSName.Text.Length > 0 Then
