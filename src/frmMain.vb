@@ -472,7 +472,7 @@ Public Class frmMain
         ' グリッドビューを設定する
         ' 戻り値　0=正常終了、0以外=異常終了
 
-        Dim intCol As Integer = 0
+        Dim lngReturn As Integer = 0
         Dim c As DataGridViewColumn
 
         Cursor.Current = Cursors.WaitCursor
@@ -568,15 +568,15 @@ Public Class frmMain
             ' 再描画開始
             Me.dgvData.Visible = True
 
-            intCol = 0
+            lngReturn = 0
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "エラー発生", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
-            intCol = -1
+            lngReturn = -1
         End Try
 
-        Return intCol
+        Return lngReturn
 
     End Function
 
