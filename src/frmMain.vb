@@ -179,7 +179,6 @@ Public Class frmMain
     Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Dim lngReturn As Integer
-        Dim intDummyTime As Integer = 0
         Dim strArg As String
         Dim frmPass As frmKaniPass
 
