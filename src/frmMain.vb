@@ -10,7 +10,7 @@ Public Class frmMain
     Private Sub cmdOut_Click(sender As Object, e As EventArgs) Handles cmdOut.Click
         ' データファイル（CSVファイル）出力
         Dim lngReturn As Integer
-        Dim strTempFileName As String
+        Dim strDefaultFileName As String
         Dim strSaveFileName As String
 
         Try
@@ -22,10 +22,10 @@ Public Class frmMain
 
 
             ' 既定のファイル名
-            strTempFileName = "ORCA 診療行為検索結果" & "-" & DateTime.Now.ToString("yyyyMMdd HHmmss") & ".csv"
+            strDefaultFileName = "ORCA 診療行為検索結果" & "-" & DateTime.Now.ToString("yyyyMMdd HHmmss") & ".csv"
 
             ' ファイル保存ダイアログボックスを表示する
-            strSaveFileName = Save_FileName(strTempFileName, Get_AppPath2(), _
+            strSaveFileName = Save_FileName(strDefaultFileName, Get_AppPath2(), _
                 "実行ファイル(*.csv)|*.csv|すべてのファイル(*.*)|*.*", "保存するファイル名")
 
             ' ファイル名を指定した場合
