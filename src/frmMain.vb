@@ -425,7 +425,6 @@ Public Class frmMain
                         Application.DoEvents()
                     Next
 
-
                     Application.DoEvents()
 
                 End While
